@@ -1,0 +1,124 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+
+' Drives Form1 as the program shows it. Every test works in the tool's own folder, so they stay
+' in this one class, which runs them one at a time.
+Public Class FormTests
+    Implements IDisposable
+
+    Private ReadOnly app As String = Application.StartupPath
+    Private ReadOnly form As New DeckName2013.Form1()
+
+    Public Sub New()
+        ' PerformClick clicks only on a shown form.
+        form.Show()
+    End Sub
+
+    ' Removes what the tests made beside the tool, so that a second run starts clean.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.Close()
+        For Each pattern In {"Deck*", "DATA_DLC*"}
+            For Each folder In Directory.GetDirectories(app, pattern)
+                Directory.Delete(folder, True)
+            Next
+        Next
+    End Sub
+
+    Private Function Find(Of T As Control)(name As String) As T
+        Return CType(form.Controls(name), T)
+    End Function
+
+    ' Clicks the button, closes the message box that the click shows and returns its text, or
+    ' Nothing when no message box was shown.
+    Private Function Click(name As String) As String
+        Dim message As String = Nothing
+        Dim timer As New Timer() With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms
+                    If open IsNot form Then
+                        message = CStr(open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(open))
+                        open.Close()
+                        Exit For
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            Find(Of Button)(name).PerformClick()
+        Finally
+            timer.Dispose()
+        End Try
+        Return message
+    End Function
+
+    <Fact>
+    Public Sub CreateLaysOutTheDeckFoldersAndHeaders()
+        Find(Of TextBox)("TextBox1").Text = "123"
+
+        Assert.Equal("Directory Created!", Click("Button1"))
+
+        Dim deck = app & "\Deck_0123_ST"
+        Dim inner = deck & "\DATA_DECKS\DECK_0123_ST"
+        For Each folder In {"AI_PERSONALITIES", "DECKS", "ART_ASSETS\ILLUSTRATIONS", "ART_ASSETS\TEXTURES\DECKS",
+                            "ART_ASSETS\TEXTURES\PLANESWALKERS", "SPECIALFX\EMITTERS", "SPECIALFX\SPECIALFX", "CARDS", "SOUNDS", "UNLOCKS"}
+            Assert.True(Directory.Exists(inner & "\DATA_ALL_PLATFORMS\" & folder), folder)
+        Next
+        For Each header In {deck & "\@header.xml", deck & "\DATA_DECKS\HEADER.XML", inner & "\HEADER.XML"}
+            Assert.Equal({"DATA_DECKS/DECK_0123_ST/DATA_ALL_PLATFORMS/", "DATA_DECKS/DECK_0123_ST/DATA_IPAD/"},
+                         XDocument.Load(header).<WAD_HEADER>.<ENTRY>.Select(Function(entry) entry.@source))
+        Next
+        Dim appinfo = XDocument.Load(inner & "\DATA_ALL_PLATFORMS\APPINFOFILE_DEFAULT.XML").Root
+        Assert.Equal("1.0123", appinfo.@Revision)
+        Assert.Equal("Data_Decks/Deck_0123_ST", appinfo.<DataPaths>.<DataPath>.Value)
+        Assert.Equal("0123", Find(Of TextBox)("TextBox1").Text)
+    End Sub
+
+    <Fact>
+    Public Sub CreateWithCHPickedEndsTheNameInCH()
+        Find(Of RadioButton)("RadioButton2").Checked = True
+        Find(Of TextBox)("TextBox1").Text = "124"
+
+        Click("Button1")
+
+        Assert.True(Directory.Exists(app & "\Deck_0124_CH"))
+        Assert.False(Directory.Exists(app & "\Deck_0124_ST"))
+    End Sub
+
+    <Fact>
+    Public Sub CreateRefusesAnExistingDeckAndLeavesItsFiles()
+        Directory.CreateDirectory(app & "\Deck_0125_ST")
+        File.WriteAllText(app & "\Deck_0125_ST\@header.xml", "mine")
+        Find(Of TextBox)("TextBox1").Text = "0125"
+
+        Assert.Equal("Directory Exists", Click("Button1"))
+
+        Assert.Equal("mine", File.ReadAllText(app & "\Deck_0125_ST\@header.xml"))
+        Assert.False(Directory.Exists(app & "\Deck_0125_ST\DATA_DECKS"))
+    End Sub
+
+    <Fact>
+    Public Sub CreateWithAnEmptyIdDoesNothing()
+        Dim before = Directory.GetDirectories(app).Length
+
+        Assert.Null(Click("Button1"))
+
+        Assert.Equal(before, Directory.GetDirectories(app).Length)
+    End Sub
+
+    <Fact>
+    Public Sub IdBoxDropsEveryKeyButDigitsEnterAndBackspace()
+        Dim onKeyPress = GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim dropped = Function(key As Char)
+                          Dim press As New KeyPressEventArgs(key)
+                          onKeyPress.Invoke(Find(Of TextBox)("TextBox1"), {press})
+                          Return press.Handled
+                      End Function
+
+        Assert.False(dropped("7"c))
+        Assert.False(dropped(ChrW(13)))
+        Assert.False(dropped(ChrW(8)))
+        Assert.True(dropped("a"c))
+    End Sub
+End Class
