@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.IO.Compression
 Imports System.Reflection
 Imports Xunit
 
@@ -22,6 +23,9 @@ Public Class FormTests
             For Each folder In Directory.GetDirectories(app, pattern)
                 Directory.Delete(folder, True)
             Next
+        Next
+        For Each made In Directory.GetFiles(app, "Deck_*")
+            File.Delete(made)
         Next
     End Sub
 
@@ -120,5 +124,62 @@ Public Class FormTests
         Assert.False(dropped(ChrW(13)))
         Assert.False(dropped(ChrW(8)))
         Assert.True(dropped("a"c))
+    End Sub
+
+    <Fact>
+    Public Sub CompilePacksACreatedDeckIntoItsWad()
+        Find(Of TextBox)("TextBox1").Text = "126"
+        Click("Button1")
+
+        Assert.Null(Click("Button2"))
+
+        ' The packer runs on its own: wait for a whole archive, with a bound.
+        Dim waited = Stopwatch.StartNew()
+        Dim wad As ZipArchive = Nothing
+        Do Until wad IsNot Nothing
+            Try
+                wad = ZipFile.OpenRead(app & "\Deck_0126_ST.WAD")
+            Catch ex As Exception When waited.Elapsed.TotalSeconds < 30
+                Threading.Thread.Sleep(200)
+            End Try
+        Loop
+        Using wad
+            Dim names = wad.Entries.Select(Function(entry) entry.FullName).ToList()
+            Assert.Contains("@header.xml", names)
+            Assert.Contains("DATA_DECKS/HEADER.XML", names)
+            Assert.Contains("DATA_DECKS/DECK_0126_ST/HEADER.XML", names)
+            Assert.Contains("DATA_DECKS/DECK_0126_ST/DATA_ALL_PLATFORMS/APPINFOFILE_DEFAULT.XML", names)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompileWithNoPackerShowsTheMessage()
+        Directory.Move(app & "\GibbedTools", app & "\GibbedTools.away")
+        Try
+            Find(Of TextBox)("TextBox1").Text = "127"
+
+            Assert.EndsWith(">  Gibbed.Duels.Pack.exe", Click("Button2"))
+        Finally
+            Directory.Move(app & "\GibbedTools.away", app & "\GibbedTools")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CompileAllWritesOnePackerLineForEachDeckAndDlcFolder()
+        For Each folder In {"Deck_0128_CH", "DATA_DLC_01", "Decks"}
+            Directory.CreateDirectory(app & "\" & folder)
+        Next
+
+        ' Starting the batch file needs the Windows command shell, which Mono refuses once the
+        ' file is written.
+        Assert.Throws(Of ComponentModel.Win32Exception)(Sub() Find(Of Button)("Button3").PerformClick())
+
+        Dim lines = File.ReadAllLines(app & "\CompileAll.bat")
+        File.Delete(app & "\CompileAll.bat")
+        Dim packer = """" & app & "\GibbedTools\bin\Gibbed.Duels.Pack.exe"" -c "
+        Assert.Equal({packer & """" & app & "\DATA_DLC_01"" """ & app & "\DATA_DLC_01.WAD""",
+                      packer & """" & app & "\Deck_0128_CH"" """ & app & "\Deck_0128_CH.WAD"""},
+                     lines.Take(lines.Length - 2).OrderBy(Function(line) line, StringComparer.Ordinal))
+        Assert.Equal({"pause", "Del CompileAll.bat"}, lines.Skip(lines.Length - 2))
     End Sub
 End Class
