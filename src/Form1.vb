@@ -1,5 +1,8 @@
 Public Class Form1
 
+    ' The ID that the last padding wrote back into the box, so a later click does not pad it again.
+    Private padded As String
+
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         ' VB treats an empty string as equal to Nothing, so an empty ID box makes the click do
         ' nothing.
@@ -18,10 +21,11 @@ Public Class Form1
             End If
             ' Adds one leading zero and writes it back into the box, so "123" becomes "0123" and
             ' the padded text is what later steps read. A shorter ID gets only one zero: "7"
-            ' becomes "07".
-            If TextBox1.Text.Length < 4 Then
+            ' becomes "07", and a later click leaves "07" as it is.
+            If TextBox1.Text.Length < 4 And TextBox1.Text <> padded Then
                 Dim format As String = TextBox1.Text
                 TextBox1.Text = "0" & format
+                padded = TextBox1.Text
             End If
 
             ' With ID "0123" and ST checked, this gives "Deck_0123_ST".
@@ -119,9 +123,10 @@ Public Class Form1
                 deckname = RadioButton2.Text
             End If
 
-            If TextBox1.Text.Length < 4 Then
+            If TextBox1.Text.Length < 4 And TextBox1.Text <> padded Then
                 Dim format As String = TextBox1.Text
                 TextBox1.Text = "0" & format
+                padded = TextBox1.Text
             End If
 
             defaultdeck = "Deck_" & TextBox1.Text & "_" & deckname

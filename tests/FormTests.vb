@@ -100,6 +100,11 @@ Public Class FormTests
 
         Assert.Equal("mine", File.ReadAllText(app & "\Deck_0125_ST\@header.xml"))
         Assert.False(Directory.Exists(app & "\Deck_0125_ST\DATA_DECKS"))
+
+        ' A second click reads the ID that the first one padded, and pads it no more.
+        Find(Of TextBox)("TextBox1").Text = "25"
+        Click("Button1")
+        Assert.Equal("Directory Exists", Click("Button1"))
     End Sub
 
     <Fact>
@@ -128,7 +133,8 @@ Public Class FormTests
 
     <Fact>
     Public Sub CompilePacksACreatedDeckIntoItsWad()
-        Find(Of TextBox)("TextBox1").Text = "126"
+        ' Create pads "26" to "026", and Compile keeps it.
+        Find(Of TextBox)("TextBox1").Text = "26"
         Click("Button1")
 
         Assert.Null(Click("Button2"))
@@ -138,7 +144,7 @@ Public Class FormTests
         Dim wad As ZipArchive = Nothing
         Do Until wad IsNot Nothing
             Try
-                wad = ZipFile.OpenRead(app & "\Deck_0126_ST.WAD")
+                wad = ZipFile.OpenRead(app & "\Deck_026_ST.WAD")
             Catch ex As Exception When waited.Elapsed.TotalSeconds < 30
                 Threading.Thread.Sleep(200)
             End Try
@@ -147,8 +153,8 @@ Public Class FormTests
             Dim names = wad.Entries.Select(Function(entry) entry.FullName).ToList()
             Assert.Contains("@header.xml", names)
             Assert.Contains("DATA_DECKS/HEADER.XML", names)
-            Assert.Contains("DATA_DECKS/DECK_0126_ST/HEADER.XML", names)
-            Assert.Contains("DATA_DECKS/DECK_0126_ST/DATA_ALL_PLATFORMS/APPINFOFILE_DEFAULT.XML", names)
+            Assert.Contains("DATA_DECKS/DECK_026_ST/HEADER.XML", names)
+            Assert.Contains("DATA_DECKS/DECK_026_ST/DATA_ALL_PLATFORMS/APPINFOFILE_DEFAULT.XML", names)
         End Using
     End Sub
 
