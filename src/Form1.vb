@@ -23,8 +23,7 @@ Public Class Form1
             ' the padded text is what later steps read. A shorter ID gets only one zero: "7"
             ' becomes "07", and a later click leaves "07" as it is.
             If TextBox1.Text.Length < 4 And TextBox1.Text <> padded Then
-                Dim format As String = TextBox1.Text
-                TextBox1.Text = "0" & format
+                TextBox1.Text = "0" & TextBox1.Text
                 padded = TextBox1.Text
             End If
 
@@ -47,23 +46,23 @@ Public Class Form1
                 writehxml(deckwxml + "\DATA_DECKS\HEADER.XML", defaultdeck)
                 ' The inner folder name is upper-cased to match the source paths that writehxml
                 ' writes with deckname.ToUpper.
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper)
-                writehxml(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\HEADER.XML", defaultdeck)
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS")
-                writeappinfo(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\APPINFOFILE_DEFAULT.XML", defaultdeck)
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\AI_PERSONALITIES")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\DECKS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\ILLUSTRATIONS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\TEXTURES")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\TEXTURES\DECKS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\TEXTURES\PLANESWALKERS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\SPECIALFX")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\SPECIALFX\EMITTERS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\SPECIALFX\SPECIALFX")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\CARDS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\SOUNDS")
-                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToString.ToUpper + "\DATA_ALL_PLATFORMS\UNLOCKS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper)
+                writehxml(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\HEADER.XML", defaultdeck)
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS")
+                writeappinfo(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\APPINFOFILE_DEFAULT.XML", defaultdeck)
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\AI_PERSONALITIES")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\DECKS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\ILLUSTRATIONS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\TEXTURES")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\TEXTURES\DECKS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\ART_ASSETS\TEXTURES\PLANESWALKERS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\SPECIALFX")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\SPECIALFX\EMITTERS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\SPECIALFX\SPECIALFX")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\CARDS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\SOUNDS")
+                IO.Directory.CreateDirectory(deckwxml + "\DATA_DECKS\" & defaultdeck.ToUpper + "\DATA_ALL_PLATFORMS\UNLOCKS")
                 Button1.Enabled = True
                 Button2.Enabled = True
                 MsgBox("Directory Created!", MsgBoxStyle.OkOnly, "Successful!")
@@ -124,8 +123,7 @@ Public Class Form1
             End If
 
             If TextBox1.Text.Length < 4 And TextBox1.Text <> padded Then
-                Dim format As String = TextBox1.Text
-                TextBox1.Text = "0" & format
+                TextBox1.Text = "0" & TextBox1.Text
                 padded = TextBox1.Text
             End If
 
@@ -142,7 +140,7 @@ Public Class Form1
                 ' thrown.
                 Process.Start(MyPSI)
             Catch ex As Exception
-                MsgBox(ex.Message.ToString + ">  " + "Gibbed.Duels.Pack.exe")
+                MsgBox(ex.Message + ">  " + "Gibbed.Duels.Pack.exe")
             End Try
         End If
 
