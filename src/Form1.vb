@@ -10,14 +10,14 @@ Public Class Form1
         Else
             'Creates the Deck Directory and the Files needed
             Dim app As String = Application.StartupPath
-            Dim deckname As String
+            Dim decktype As String
             Dim defaultdeck As String
             Dim deckwxml As String
 
             If RadioButton1.Checked Then
-                deckname = RadioButton1.Text
+                decktype = RadioButton1.Text
             Else
-                deckname = RadioButton2.Text
+                decktype = RadioButton2.Text
             End If
             ' Adds one leading zero and writes it back into the box, so "123" becomes "0123" and
             ' the padded text is what later steps read. A shorter ID gets only one zero: "7"
@@ -28,7 +28,7 @@ Public Class Form1
             End If
 
             ' With ID "0123" and ST checked, this gives "Deck_0123_ST".
-            defaultdeck = "Deck_" & TextBox1.Text & "_" & deckname
+            defaultdeck = "Deck_" & TextBox1.Text & "_" & decktype
             deckwxml = app + "\" + defaultdeck
 
 
@@ -112,14 +112,14 @@ Public Class Form1
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         If TextBox1.Text = Nothing Then
         Else
-            Dim execle As String = "\GibbedTools\bin"
+            Dim packerfolder As String = "\GibbedTools\bin"
             Dim app As String = Application.StartupPath
-            Dim deckname As String
+            Dim decktype As String
             Dim defaultdeck As String
             If RadioButton1.Checked Then
-                deckname = RadioButton1.Text
+                decktype = RadioButton1.Text
             Else
-                deckname = RadioButton2.Text
+                decktype = RadioButton2.Text
             End If
 
             If TextBox1.Text.Length < 4 And TextBox1.Text <> padded Then
@@ -127,10 +127,10 @@ Public Class Form1
                 padded = TextBox1.Text
             End If
 
-            defaultdeck = "Deck_" & TextBox1.Text & "_" & deckname
+            defaultdeck = "Deck_" & TextBox1.Text & "_" & decktype
 
             Dim MyPSI As New ProcessStartInfo()
-            MyPSI.FileName = app & execle & "\Gibbed.Duels.Pack.exe"
+            MyPSI.FileName = app & packerfolder & "\Gibbed.Duels.Pack.exe"
             ' Arguments are "-c <deck folder> <deck folder>.WAD". Each path is quoted because the
             ' startup path may contain spaces.
             MyPSI.Arguments = "-c " & """" & app + "\" & defaultdeck + """" & " " & """" & app & "\" & defaultdeck & ".WAD" & """"
@@ -148,7 +148,7 @@ Public Class Form1
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim app As String = Application.StartupPath
-        Dim execle As String = "\GibbedTools\bin"
+        Dim packerfolder As String = "\GibbedTools\bin"
         Dim dir As New System.IO.DirectoryInfo(app)
         Dim FD As System.IO.DirectoryInfo() = dir.GetDirectories
         Dim foundDirectory As System.IO.DirectoryInfo
@@ -157,7 +157,7 @@ Public Class Form1
             ' The match is case-insensitive and looks anywhere in the folder name, so DLC folders
             ' are packed along with deck folders.
             If foundDirectory.Name.ToUpper.Contains("DATA_DLC") Or foundDirectory.Name.ToUpper.Contains("DECK_") Then
-                TextBox2.Text &= """" & app & execle & "\Gibbed.Duels.Pack.exe" & """" & " -c " & """" & app + "\" & foundDirectory.Name & """" & " " & """" & app & "\" & foundDirectory.Name & ".WAD" & """" & vbCrLf
+                TextBox2.Text &= """" & app & packerfolder & "\Gibbed.Duels.Pack.exe" & """" & " -c " & """" & app + "\" & foundDirectory.Name & """" & " " & """" & app & "\" & foundDirectory.Name & ".WAD" & """" & vbCrLf
             End If
         Next
         ' The batch file pauses so the output can be read, then deletes itself.
