@@ -104,7 +104,7 @@ Public Class Form1
 
     Private Sub TextBox1_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Only Enter (13), Backspace (8) and digit keys get into the ID box.
-        If Not (Asc(e.KeyChar) = 13 OrElse Asc(e.KeyChar) = 8 OrElse IsNumeric(e.KeyChar)) Then
+        If Not (e.KeyChar = ControlChars.Cr OrElse e.KeyChar = ControlChars.Back OrElse IsNumeric(e.KeyChar)) Then
             e.Handled = True
         End If
     End Sub
